@@ -15,8 +15,8 @@ namespace DeltaMAXCSharp2005Client
         private DeltaMAX.Patch delta_max;
 
         /// <summary>
-        /// Defaults used by Restore Defaults; the shown code never assigns them, so they keep the
-        /// values they hold when the button is clicked.
+        /// Defaults used by Restore Defaults: the options the library starts with, kept by the
+        /// constructor.
         /// </summary>
         private int m_nDefault_MemoryMax;
         private int m_nDefault_MemoryMaxPercent;
@@ -64,6 +64,26 @@ namespace DeltaMAXCSharp2005Client
         private System.Windows.Forms.Label label9;
         private System.Windows.Forms.Label label10;
         private System.Windows.Forms.Button btnAbort;
+
+        public MainForm()
+        {
+            InitializeComponent();
+
+            delta_max = new DeltaMAX.Patch();
+            delta_max.Progress += DeltaMAX_OnProgress;
+            delta_max.Message += DeltaMAX_OnMessage;
+
+            // Keep the options the dll returns when first initialized for Restore Defaults
+            m_nDefault_MemoryMax = delta_max.MemoryMax;
+            m_nDefault_MemoryMaxPercent = delta_max.MemoryMaxPercent;
+            m_nDefault_FreeMemoryMinimum = delta_max.FreeMemoryMin;
+            m_nDefault_LowMemMode = delta_max.LowMemMode;
+            m_nDefault_FootprintSize = delta_max.FootprintSize;
+            m_bDefault_AutoIncreateFootprint = delta_max.AutoIncreaseFootprintSize;
+            m_bDefault_EnableMultipass = delta_max.EnableMultiPass;
+            m_nDefault_MultiPassThreshold = delta_max.MultiPassThreshold;
+            m_nDefault_MultiPassAdditionalPasses = delta_max.MultiPassMaxAdditionalPasses;
+        }
 
         private void MainForm_Load(object sender, EventArgs e)
         {
