@@ -114,12 +114,7 @@ namespace DeltaMAX
                     if (i + f < tgt.Length) h = (h - tgt[i] * pow) * HashBase + tgt[i + f];
                     i++;
                 }
-                int pct = (int)(i * 100L / tgt.Length);
-                if (pct > shown && pct < 100)
-                {
-                    shown = pct;
-                    if (Step(pct)) return ErrAborted;
-                }
+                if (StepTo(i, tgt.Length, ref shown)) return ErrAborted;
             }
             WriteAdd(w, tgt, pending, tgt.Length - pending);
             w.Write(OpEnd);
@@ -160,12 +155,7 @@ namespace DeltaMAX
                         output.Write(b, 0, n);
                     }
                     else return ErrNotDiff;
-                    int pct = (int)(r.BaseStream.Position * 100 / d.Length);
-                    if (pct > shown && pct < 100)
-                    {
-                        shown = pct;
-                        if (Step(pct)) return ErrAborted;
-                    }
+                    if (StepTo(r.BaseStream.Position, d.Length, ref shown)) return ErrAborted;
                 }
             }
             catch (EndOfStreamException) { return ErrNotDiff; }
@@ -181,6 +171,15 @@ namespace DeltaMAX
         {
             if (Progress != null) Progress(pct);
             return Cancelled;
+        }
+
+        // Raises Progress each time a whole percent more of the work is done, short of 100.
+        private bool StepTo(long done, long total, ref int shown)
+        {
+            int pct = (int)(done * 100 / total);
+            if (pct <= shown || pct >= 100) return false;
+            shown = pct;
+            return Step(pct);
         }
 
         private void OnMessage(int nMessage)
