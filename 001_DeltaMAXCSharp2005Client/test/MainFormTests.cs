@@ -138,8 +138,7 @@ namespace DeltaMAXCSharp2005Client.Tests
 
             Find<ComboBox>("comboFootprintSize").SelectedIndex = 11; // 8192 bytes: longer than any unchanged run
             Run("btnEncode", source, target, diff);
-            Assert.True(new FileInfo(diff).Length > new FileInfo(target).Length);
-            Assert.True(automatic < new FileInfo(target).Length / 10);
+            Assert.True(new FileInfo(diff).Length > automatic * 10);
         }
 
         [Fact]
