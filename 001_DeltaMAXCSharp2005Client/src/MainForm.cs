@@ -222,6 +222,7 @@ namespace DeltaMAXCSharp2005Client
 
             // Enable and disable buttons
             this.btnAbort.Enabled = true;
+            this.btnEncode.Enabled = this.btnDecode.Enabled = this.btnRestoreDefaults.Enabled = false;
             this.ProgressBar.Value = 0;
             this.txtOutput.Clear();
             delta_max.Cancelled = false;
@@ -244,8 +245,9 @@ namespace DeltaMAXCSharp2005Client
 				AddLineToOutputWindow("Encoding failed: " + delta_max.GetErrorString(nRet));
 			}
 			// Runs on both success and failure, but an exception from Encode would leave Abort
-			// enabled.
+			// enabled and the other buttons disabled.
 			this.btnAbort.Enabled = false;
+			this.btnEncode.Enabled = this.btnDecode.Enabled = this.btnRestoreDefaults.Enabled = true;
         }
 
         /// <summary>
@@ -261,6 +263,7 @@ namespace DeltaMAXCSharp2005Client
 
             // Enable and disable buttons
             this.btnAbort.Enabled = true;
+            this.btnEncode.Enabled = this.btnDecode.Enabled = this.btnRestoreDefaults.Enabled = false;
             this.ProgressBar.Value = 0;
             this.txtOutput.Clear();
             delta_max.Cancelled = false;
@@ -283,6 +286,7 @@ namespace DeltaMAXCSharp2005Client
                 AddLineToOutputWindow("Decoding failed: " + delta_max.GetErrorString(nRet));
             }
             this.btnAbort.Enabled = false;
+            this.btnEncode.Enabled = this.btnDecode.Enabled = this.btnRestoreDefaults.Enabled = true;
         }
 
         // Abort encoding or decoding

@@ -46,6 +46,9 @@ namespace DeltaMAXCSharp2005Client.Tests
             Find<Button>(button).PerformClick();
         }
 
+        // Encode, Decode and Defaults must not start a nested run or change options while a run pumps messages.
+        private bool OthersEnabled() => Find<Button>("btnEncode").Enabled || Find<Button>("btnDecode").Enabled || Find<Button>("btnRestoreDefaults").Enabled;
+
         private void AssertShowsStartingOptions()
         {
             var engine = new DeltaMAX.Patch();
@@ -116,15 +119,17 @@ namespace DeltaMAXCSharp2005Client.Tests
         {
             var engine = (DeltaMAX.Patch)typeof(MainForm)
                 .GetField("delta_max", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(form);
-            bool clicked = false;
+            bool clicked = false, othersOffMidRun = false;
             engine.Progress += pct =>
             {
-                if (pct > 0 && !clicked) { clicked = true; Find<Button>("btnAbort").PerformClick(); }
+                if (pct > 0 && !clicked) { clicked = true; othersOffMidRun = !OthersEnabled(); Find<Button>("btnAbort").PerformClick(); }
             };
 
             Run("btnEncode", source, target, diff);
             Assert.Contains("Encoding failed: Aborted by the user.", Output);
             Assert.False(File.Exists(diff));
+            Assert.True(othersOffMidRun);
+            Assert.True(OthersEnabled());
 
             Run("btnEncode", source, target, diff);
             Assert.Contains("Encoding completed successfully!", Output);
